@@ -265,7 +265,7 @@ Partial Public Class DrawingWindow
         color1 = ColorConverter.ConvertFromString(renkkodlari.Items(0).ToString)
         ApplyPenColor()
     End Sub
-    Private Sub beyaz_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles beyaz.Click
+    Private Sub beyaz_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles WhiteButton2.Click
         color1 = ColorConverter.ConvertFromString(renkkodlari.Items(4).ToString)
         ApplyPenColor()
     End Sub
@@ -536,9 +536,9 @@ Partial Public Class DrawingWindow
             ' Uses the same page mapping as temizle2. The current page is reloaded because passive
             ' mode navigated katman to an empty address.
             If _pageNumber = 0 Then
-                katman.Navigate(kagitlar.Item(20))
+                katman.Navigate(kagitlar(20))
             Else
-                katman.Navigate(kagitlar.Item(_pageNumber - 1))
+                katman.Navigate(kagitlar(_pageNumber - 1))
             End If
             ApplyPenColor()
             kaydirma.VerticalScrollBarVisibility = ScrollBarVisibility.Hidden
@@ -548,7 +548,7 @@ Partial Public Class DrawingWindow
     ''' <summary>
     ''' Selects freehand ink and leaves passive mode if it was on.
     ''' </summary>
-    Private Sub alem_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles alem.Click
+    Private Sub alem_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles HidePanelsButton.Click
         cizgisorgu = True
         silgiaktif = False
         cizgisilaktif = False
@@ -602,9 +602,9 @@ Partial Public Class DrawingWindow
         ' Page 0 maps to kagitlar item 20 and page n to item n - 1, for example page 3 to item 2.
         ' So kagitlar needs at least 21 items.
         If _pageNumber = 0 Then
-            katman.Navigate(kagitlar.Item(20))
+            katman.Navigate(kagitlar(20))
         Else
-            katman.Navigate(kagitlar.Item(_pageNumber - 1))
+            katman.Navigate(kagitlar(_pageNumber - 1))
         End If
     End Sub
     Private Sub ekranayaz(ByVal sender As Object, ByVal e As RoutedEventArgs)
@@ -628,7 +628,7 @@ Partial Public Class DrawingWindow
         saydam.Cursor = Cursors.Arrow
         saydam.EditingMode = InkCanvasEditingMode.Ink
         _pageNumber = 0
-        katman.Navigate(kagitlar.Item(20))
+        katman.Navigate(kagitlar(20))
         butonrengi(_pageNumber)
         sayfayigeriyukle()
         cubugugoster.Visibility = Windows.Visibility.Hidden
@@ -701,9 +701,9 @@ Partial Public Class DrawingWindow
     End Sub
     Sub buyut(ByVal sender As Object, ByVal e As RoutedEventArgs)
         If _pageNumber = 0 Then
-            katman.Navigate(kagitlar.Item(20))
+            katman.Navigate(kagitlar(20))
         Else
-            katman.Navigate(kagitlar.Item(_pageNumber - 1))
+            katman.Navigate(kagitlar(_pageNumber - 1))
         End If
         panel.Visibility = Windows.Visibility.Visible
         undo2()

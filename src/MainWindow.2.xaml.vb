@@ -1,5 +1,5 @@
 Imports System.IO
-Imports basla
+Imports AlmeLia.basla
 Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Input

@@ -394,11 +394,11 @@ Partial Public Class DrawingWindow
 
             ' The page is shown in katman before its background is changed.
             katman.Navigate(kagitlar(20))
-            kagitlar(20).bos()
+            kagitlar(20).ShowBlankBackground()
 
         Else
             katman.Navigate(kagitlar(_pageNumber - 1))
-            kagitlar(_pageNumber - 1).bos()
+            kagitlar(_pageNumber - 1).ShowBlankBackground()
         End If
     End Sub
     Private Sub cizgili(sender As Object, e As RoutedEventArgs)
@@ -458,12 +458,12 @@ Partial Public Class DrawingWindow
     Private Sub bosyap_Click(sender As Object, e As RoutedEventArgs) Handles bosyap.Click
         If _pageNumber = 0 Then
 
-            kagitlar(20).bos()
+            kagitlar(20).ShowBlankBackground()
 
             acilirpanellerigizle()
         Else
 
-            kagitlar(_pageNumber - 1).bos()
+            kagitlar(_pageNumber - 1).ShowBlankBackground()
 
             acilirpanellerigizle()
         End If
@@ -474,7 +474,7 @@ Partial Public Class DrawingWindow
         ' Page 0 never gets a black or white background. When _pageNumber is 0, the pop-up panels
         ' are also left open.
         If _pageNumber = 0 Then Exit Sub
-        kagitlar(_pageNumber - 1).siyahekranyap()
+        kagitlar(_pageNumber - 1).SetDarkBackground()
 
         acilirpanellerigizle()
 
@@ -483,7 +483,7 @@ Partial Public Class DrawingWindow
     Private Sub beyazyap_Click(sender As Object, e As RoutedEventArgs) Handles beyazyap.Click
         ' The same page 0 rule applies as for the black background.
         If _pageNumber = 0 Then Exit Sub
-        kagitlar(_pageNumber - 1).beyazekranyap()
+        kagitlar(_pageNumber - 1).SetWhiteBackground()
 
         acilirpanellerigizle()
 

@@ -5,8 +5,8 @@ Imports System.Windows.Ink
 Imports System.Windows.Input
 Imports System.Windows.Media
 Imports System.Windows.Shapes
+Imports Drawing = System.Drawing
 
-<Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class DrawingWindow
     Inherits System.Windows.Window
 
@@ -210,102 +210,6 @@ Partial Public Class DrawingWindow
     ''' stored.
     ''' </summary>
     Dim cevaplar(19) As String
-
-    Friend WithEvents EraseButton As System.Windows.Controls.Button
-
-    Friend WithEvents alinti As System.Windows.Controls.Button
-
-    Friend WithEvents SavePngButton As System.Windows.Controls.Button
-
-    Friend WithEvents kapat As System.Windows.Controls.Image
-
-    Friend WithEvents ShrinkImage As System.Windows.Controls.Image
-
-    Friend WithEvents SideImage As System.Windows.Controls.Image
-
-    Friend WithEvents gerii As System.Windows.Controls.Button
-
-    Friend WithEvents ScreenTextButton As System.Windows.Controls.Button
-
-    Friend WithEvents aracpaneli As System.Windows.Controls.Canvas
-
-    Friend WithEvents kareliyap As System.Windows.Controls.Button
-
-    Friend WithEvents LineButton As System.Windows.Controls.Button
-
-    Friend WithEvents bosyap As System.Windows.Controls.Button
-
-    Friend WithEvents BlackButton As System.Windows.Controls.Button
-
-    Friend WithEvents WhiteButton As System.Windows.Controls.Button
-
-    Friend WithEvents artir As System.Windows.Controls.Button
-
-    Friend WithEvents azalt As System.Windows.Controls.Button
-
-    Friend WithEvents standart As System.Windows.Controls.Button
-
-    Friend WithEvents cevappaneli As System.Windows.Controls.Canvas
-
-    Friend WithEvents cevapgoster As System.Windows.Controls.Label
-
-    Friend WithEvents SizePanel As System.Windows.Controls.Canvas
-
-    Friend WithEvents sekizr As System.Windows.Shapes.Rectangle
-
-    Friend WithEvents sekiz As System.Windows.Shapes.Ellipse
-
-    Friend WithEvents dörtr As System.Windows.Shapes.Rectangle
-
-    Friend WithEvents TwoRectangle As System.Windows.Shapes.Rectangle
-
-    Friend WithEvents OneRectangle As System.Windows.Shapes.Rectangle
-
-    Friend WithEvents sifirr As System.Windows.Shapes.Rectangle
-
-    Friend WithEvents dört As System.Windows.Shapes.Ellipse
-
-    Friend WithEvents TwoEllipse As System.Windows.Shapes.Ellipse
-
-    Friend WithEvents OneEllipse As System.Windows.Shapes.Ellipse
-
-    Friend WithEvents sifir As System.Windows.Shapes.Ellipse
-
-    Friend WithEvents geometri As System.Windows.Controls.Canvas
-
-    Friend WithEvents line As System.Windows.Shapes.Rectangle
-
-    Friend WithEvents SecondLineShape As System.Windows.Shapes.Line
-
-    Friend WithEvents rectangle1 As System.Windows.Shapes.Rectangle
-
-    Friend WithEvents rectangle2 As System.Windows.Shapes.Rectangle
-
-    Friend WithEvents oval1 As System.Windows.Shapes.Rectangle
-
-    Friend WithEvents oval2 As System.Windows.Shapes.Rectangle
-
-    Friend WithEvents cember1 As System.Windows.Shapes.Rectangle
-
-    Friend WithEvents cember2 As System.Windows.Shapes.Rectangle
-
-    Friend WithEvents digersekiller As System.Windows.Controls.Button
-
-    Friend WithEvents ekrandantikla As System.Windows.Controls.Button
-
-    Friend WithEvents sayfa1 As System.Windows.Controls.Button
-
-    Friend WithEvents sayfa8 As System.Windows.Controls.Button
-
-    Friend WithEvents sayfa2 As System.Windows.Controls.Button
-
-    Friend WithEvents sayfa9 As System.Windows.Controls.Button
-
-    Friend WithEvents sayfa3 As System.Windows.Controls.Button
-
-    Friend WithEvents sayfa10 As System.Windows.Controls.Button
-
-    Friend WithEvents sayfa4 As System.Windows.Controls.Button
 
     ''' <summary>
     ''' Field initializers have already run when this body starts. Any code that touches the named

@@ -7,31 +7,6 @@ Imports System.Windows.Media.Imaging
 Partial Public Class DrawingWindow
     Inherits Window
 
-    Friend WithEvents kaydirma As ScrollViewer
-    Friend WithEvents saydam As InkCanvas
-    Friend WithEvents solustkose As System.Windows.Shapes.Rectangle
-    Friend WithEvents silgicanvas As Canvas
-    Friend WithEvents buyutmedugmesi As Image
-    Friend WithEvents silgi As System.Windows.Shapes.Rectangle
-    Friend WithEvents panel As Canvas
-    Friend WithEvents kirmizi As Button
-    Friend WithEvents BlackButton2 As Button
-    Friend WithEvents YellowButton As Button
-    Friend WithEvents yeşil As Button
-    Friend WithEvents WhiteButton2 As Button
-    Friend WithEvents bordo As Button
-    Friend WithEvents acikyeşil As Button
-    Friend WithEvents turuncu As Button
-    Friend WithEvents pembe As Button
-    Friend WithEvents BlueButton As Button
-    Friend WithEvents deneme As Button
-    Friend WithEvents temiz As Button
-    Friend WithEvents HidePanelsButton As Button
-    Friend WithEvents SelectButton As Button
-    Friend WithEvents geometripanel As Button
-    Friend WithEvents digerleri As Button
-    Friend WithEvents temizle As Button
-
 #Region " yan page yan panel yan hızlı kontroller "
 
     ''' <summary>
@@ -78,7 +53,7 @@ Partial Public Class DrawingWindow
     ''' <summary>
     ''' Moving over any of these tool buttons closes open pop-up panels.
     ''' </summary>
-    Private Sub alem_MouseMove(sender As Object, e As MouseEventArgs) Handles HidePanelsButton.MouseMove, deneme.MouseMove, SelectButton.MouseMove, sil.MouseMove, alinti.MouseMove, gerii.MouseMove, ekranyazi.MouseMove
+    Private Sub alem_MouseMove(sender As Object, e As MouseEventArgs) Handles HidePanelsButton.MouseMove, deneme.MouseMove, SelectButton.MouseMove, sil.MouseMove, alinti.MouseMove, gerii.MouseMove, ScreenTextButton.MouseMove
 
         acilirpanellerigizle()
 

@@ -22,7 +22,6 @@ Partial Public Class DrawingWindow
 
     Dim _eraserPosition As Point
 
-    Friend WithEvents sayfalar As System.Windows.Controls.Button
 
 
 
