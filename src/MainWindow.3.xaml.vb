@@ -321,10 +321,11 @@ Partial Public Class DrawingWindow
 
     End Sub
     ''' <summary>
-    ''' Going back from page 1 wraps round to page 20 instead of stopping.
+    ''' Going back from page 1, or from the screen page 0, wraps round to page 20 instead of
+    ''' stopping.
     ''' </summary>
     Private Sub gerisayfa_MouseUp(sender As Object, e As Input.MouseButtonEventArgs) Handles gerisayfa.MouseUp
-        If _pageNumber = 1 Then
+        If _pageNumber = 1 Or _pageNumber = 0 Then
             sayfayiyedekle()
             saydam.Strokes.Clear()
             saydam.Children.Clear()

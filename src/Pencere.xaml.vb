@@ -253,19 +253,19 @@ Partial Public Class DrawingWindow
 
     Private Sub artir_Click(sender As Object, e As RoutedEventArgs) Handles artir.Click
 
-        kagitlar(_pageNumber - 1).artir()
+        If _pageNumber = 0 Then kagitlar(20).artir() Else kagitlar(_pageNumber - 1).artir()
 
     End Sub
 
     Private Sub azalt_Click(sender As Object, e As RoutedEventArgs) Handles azalt.Click
 
-        kagitlar(_pageNumber - 1).azalt()
+        If _pageNumber = 0 Then kagitlar(20).azalt() Else kagitlar(_pageNumber - 1).azalt()
 
     End Sub
 
     Private Sub standart_Click(sender As Object, e As RoutedEventArgs) Handles standart.Click
 
-        kagitlar(_pageNumber - 1).standart()
+        If _pageNumber = 0 Then kagitlar(20).standart() Else kagitlar(_pageNumber - 1).standart()
 
     End Sub
 
