@@ -46,11 +46,11 @@ Partial Public Class DrawingWindow
                         yapilanislemler.Items.Add("sec")
                         tekkayit = 0
                         secmek()
-                        ' Removing and re-adding katman moves it to the end of Children, so it
-                        ' draws above the other children.
+                        ' Removing and re-inserting katman keeps it first in Children, so it
+                        ' draws under the other children.
                         saydam.Children.Remove(katman)
                         katman.NavigationUIVisibility = Navigation.NavigationUIVisibility.Hidden
-                        saydam.Children.Add(katman)
+                        saydam.Children.Insert(0, katman)
                     Else
                         If cizgisorgu = True Then
                             saydam.Cursor = Cursors.Arrow

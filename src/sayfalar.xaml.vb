@@ -67,12 +67,12 @@ Partial Public Class DrawingWindow
                         tekkayit = 0
                         secmek()
 
-                        ' Removing katman and adding it again makes it the last child, so it is
-                        ' drawn above the other children. Adding it without removing it first
+                        ' Removing katman and inserting it again keeps it the first child, so it is
+                        ' drawn under the other children. Inserting it without removing it first
                         ' would fail, because it is already a child.
                         saydam.Children.Remove(katman)
                         katman.NavigationUIVisibility = Navigation.NavigationUIVisibility.Hidden
-                        saydam.Children.Add(katman)
+                        saydam.Children.Insert(0, katman)
 
 
                     Else
