@@ -637,8 +637,8 @@ Partial Public Class DrawingWindow
         acilirpanellerigizle()
         ' A question can only be cut from a book page, so page 0 is refused.
         If _pageNumber <> 0 Then
-            ' Records whether the page was scrolled away from the top when cutting started.
-            kaydirmahafizasi = Not CBool(kaydirma.VerticalOffset = 0)
+            ' Records the page's scroll offset when cutting started.
+            kaydirmahafizasi = kaydirma.VerticalOffset
             kaydirma.VerticalScrollBarVisibility = ScrollBarVisibility.Hidden
             saydam.Background = New System.Windows.Media.SolidColorBrush(System.Windows.Media.ColorConverter.ConvertFromString("#00000000"))
             saydam.EditingMode = InkCanvasEditingMode.None
@@ -660,12 +660,14 @@ Partial Public Class DrawingWindow
     Private Sub alintiresimkodlar(ByVal form As Page1, ByVal cek As System.Drawing.Bitmap)
         Dim resimgelsin As ImageSource
         ' Converts the GDI bitmap to a WPF ImageSource so Page1 can show it.
+        Dim tutamac As IntPtr = cek.GetHbitmap()
         resimgelsin = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(
-               cek.GetHbitmap(),
+               tutamac,
                IntPtr.Zero,
                Int32Rect.Empty,
                BitmapSizeOptions.FromEmptyOptions())
-        If Not kaydirmahafizasi Then
+        DeleteObject(tutamac)
+        If kaydirmahafizasi = 0 Then
             form.digersekiller(resimgelsin, CInt(kaydirma.VerticalOffset))
         Else
             form.digersekiller(resimgelsin, CInt(kaydirmahafizasi))

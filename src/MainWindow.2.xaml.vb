@@ -157,7 +157,7 @@ Partial Public Class DrawingWindow
                 konum.X = Mouse.GetPosition(ogren).X
                 konum.Y = Mouse.GetPosition(ogren).Y
                 If geneldegiskenler.arkasayfadaresimtiklandi = False Then
-                    If ogren.Name <> "solustkose" Or ogren.Name <> "buyutmedugmesi" Then
+                    If ogren.Name <> "solustkose" And ogren.Name <> "buyutmedugmesi" Then
                         solustkose.Visibility = Visibility.Visible
                         buyutmedugmesi.Visibility = Visibility.Visible
                     End If
@@ -341,12 +341,12 @@ Partial Public Class DrawingWindow
                             ' (100,100) and end (130,160) give a 60x60 circle at (100,100).
                             If _endPoint.X < _startPoint.X Then
                                 If _endPoint.Y < _startPoint.Y Then
-                                    InkCanvas.SetLeft(gostermelikelips, _endPoint.X)
+                                    InkCanvas.SetLeft(gostermelikelips, _startPoint.X - Math.Abs(_endPoint.Y - _startPoint.Y))
                                     InkCanvas.SetTop(gostermelikelips, _endPoint.Y)
                                     gostermelikelips.Height = Math.Abs(_endPoint.Y - _startPoint.Y)
                                     gostermelikelips.Width = Math.Abs(_endPoint.Y - _startPoint.Y)
                                 Else
-                                    InkCanvas.SetLeft(gostermelikelips, _endPoint.X)
+                                    InkCanvas.SetLeft(gostermelikelips, _startPoint.X - Math.Abs(_endPoint.Y - _startPoint.Y))
                                     InkCanvas.SetTop(gostermelikelips, _startPoint.Y)
                                     gostermelikelips.Height = Math.Abs(_endPoint.Y - _startPoint.Y)
                                     gostermelikelips.Width = Math.Abs(_endPoint.Y - _startPoint.Y)

@@ -657,7 +657,7 @@ Partial Public Class DrawingWindow
         If bitis.X < baslangic.X Then
             If bitis.Y < baslangic.Y Then
 
-                InkCanvas.SetLeft(cember, bitis.X)
+                InkCanvas.SetLeft(cember, baslangic.X - Math.Abs(bitis.Y - baslangic.Y))
                 InkCanvas.SetTop(cember, bitis.Y)
                 cember.Height = Math.Abs(bitis.Y - baslangic.Y)
                 ' Width copies the Y difference on purpose, so that Height and Width are always
@@ -666,7 +666,7 @@ Partial Public Class DrawingWindow
             Else
 
 
-                InkCanvas.SetLeft(cember, bitis.X)
+                InkCanvas.SetLeft(cember, baslangic.X - Math.Abs(bitis.Y - baslangic.Y))
                 InkCanvas.SetTop(cember, baslangic.Y)
 
                 cember.Height = Math.Abs(bitis.Y - baslangic.Y)

@@ -17,6 +17,8 @@ Partial Public Class DrawingWindow
     ''' </summary>
     <DllImport("user32.dll")> Private Shared Function GetAsyncKeyState(vKey As Integer) As UShort
     End Function
+    <DllImport("gdi32.dll")> Friend Shared Function DeleteObject(hObject As IntPtr) As Boolean
+    End Function
 
 
     ''' <summary>
@@ -40,7 +42,7 @@ Partial Public Class DrawingWindow
     Dim dikdortgensorgu As Boolean = False
     Dim ovalsorgu As Boolean = False
     Dim cembersorgu As Boolean = False
-    Dim kaydirmahafizasi As Boolean = False
+    Dim kaydirmahafizasi As Double = 0
     ''' <summary>
     ''' A Visual Basic array declares its upper bound, so (20) gives 21 elements, indices 0 through
     ''' 20.

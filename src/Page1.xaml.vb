@@ -68,6 +68,8 @@ Partial Public Class Page1
         If basla.geneldegiskenler.resimekleniyor = True Then
             yenires.Height = 200
             yenires.Width = 200 * (kaynak.Width / kaynak.Height)
+            Canvas.SetLeft(yenires, (basla.geneldegiskenler.sayfagenisligi - yenires.Width) / 2)
+            Canvas.SetTop(yenires, 250)
             basla.geneldegiskenler.resimekleniyor = False
         Else
             ' Wide pages get pictures at 1.5x, so 300x200 becomes 450x300.
@@ -199,11 +201,16 @@ Partial Public Class Page1
                 t += 1
             Next
 
+            Dim tutamac As IntPtr = b.GetHbitmap()
             zemin.Source = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(
-     b.GetHbitmap(),
+     tutamac,
      IntPtr.Zero,
      Int32Rect.Empty,
      BitmapSizeOptions.FromEmptyOptions())
+            DrawingWindow.DeleteObject(tutamac)
+            p.Dispose()
+            g.Dispose()
+            b.Dispose()
             ' Set only after drawing succeeds. artir, azalt and standart read it to know which
             ' background to redraw.
             sayfaayari = "kareli"
@@ -225,11 +232,16 @@ Partial Public Class Page1
             g.DrawLine(p, 1, 1 + GridSpacing * goy, CInt(Me.Width), 1 + GridSpacing * goy)
             s += 1
         Next
+        Dim tutamac As IntPtr = b.GetHbitmap()
         zemin.Source = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(
-     b.GetHbitmap(),
+     tutamac,
      IntPtr.Zero,
      Int32Rect.Empty,
      BitmapSizeOptions.FromEmptyOptions())
+        DrawingWindow.DeleteObject(tutamac)
+        p.Dispose()
+        g.Dispose()
+        b.Dispose()
         sayfaayari = "cizgili"
     End Sub
     Public Sub ShowBlankBackground()
@@ -242,11 +254,14 @@ Partial Public Class Page1
             ' A new ARGB bitmap is fully transparent, so the page Background (white or gray) shows
             ' through.
             Dim b As System.Drawing.Bitmap = New System.Drawing.Bitmap(Me.Width, Me.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+            Dim tutamac As IntPtr = b.GetHbitmap()
             zemin.Source = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(
-     b.GetHbitmap(),
+     tutamac,
      IntPtr.Zero,
      Int32Rect.Empty,
      BitmapSizeOptions.FromEmptyOptions())
+            DrawingWindow.DeleteObject(tutamac)
+            b.Dispose()
             ' With "bos", spacing changes do nothing.
             sayfaayari = "bos"
         Catch ex As Exception

@@ -110,7 +110,7 @@ Partial Public Class DrawingWindow
         ' This scrolls back to the offset held in kaydirmahafizasi.
         kaydirma.ScrollToVerticalOffset(kaydirmahafizasi)
 
-        kaydirmahafizasi = False
+        kaydirmahafizasi = 0
 
         ApplyPenColor()
 
@@ -139,6 +139,7 @@ Partial Public Class DrawingWindow
         Dim grafikler As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(ekrangoruntu)
 
         grafikler.CopyFromScreen(0, 0, 0, 0, ekransizesi, System.Drawing.CopyPixelOperation.SourceCopy)
+        grafikler.Dispose()
 
         ' The screen is captured before the dialog opens, so the dialog is not in the image.
         If saveFile.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -146,6 +147,7 @@ Partial Public Class DrawingWindow
             ekrangoruntu.Save(saveFile.FileName)
 
         End If
+        ekrangoruntu.Dispose()
 
     End Sub
 
@@ -426,9 +428,9 @@ Partial Public Class DrawingWindow
 
     Public Shared Function IsKeyPushedDown(ByVal vKey As System.Windows.Forms.Keys) As Boolean
 
-        ' GetAsyncKeyState is read at call time. Any nonzero result counts as pressed, including
-        ' the low bit that marks a press since the previous call.
-        Return CBool(0 <> GetAsyncKeyState(vKey))
+        ' GetAsyncKeyState is read at call time. Only the high bit, set while the key is held,
+        ' counts as pressed.
+        Return CBool(0 <> (GetAsyncKeyState(vKey) And &H8000))
 
     End Function
 

@@ -144,18 +144,20 @@ Partial Public Class DrawingWindow
                                             boyut.Height = CInt(gostermelikdikdortgen.Height)
                                             Dim resimic As New System.Drawing.Bitmap(CInt(gostermelikdikdortgen.Width), CInt(gostermelikdikdortgen.Height), System.Drawing.Imaging.PixelFormat.Format32bppArgb)
                                             Dim resimicgrafik As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(resimic)
-                                            resimicgrafik.CopyFromScreen(CInt(InkCanvas.GetLeft(gostermelikdikdortgen) - 7), CInt(InkCanvas.GetTop(gostermelikdikdortgen) - 7), 0, 0, resimic.Size, System.Drawing.CopyPixelOperation.SourceCopy)
+                                            resimicgrafik.CopyFromScreen(CInt(InkCanvas.GetLeft(gostermelikdikdortgen) - 7), CInt(InkCanvas.GetTop(gostermelikdikdortgen) - 7 - kaydirma.VerticalOffset), 0, 0, resimic.Size, System.Drawing.CopyPixelOperation.SourceCopy)
+                                            resimicgrafik.Dispose()
                                             ' _pageNumber counts from 1 and kagitlar from 0, so
                                             ' page 1 is kagitlar(0). _pageNumber must be at least
                                             ' 1.
                                             alintiresimkodlar(kagitlar(_pageNumber - 1), resimic)
+                                            resimic.Dispose()
                                             ' If any step above throws, the outer Try skips the
                                             ' rest. alintiaktif then stays set, and sayfalar and
                                             ' cubugugoster keep their visibility.
                                             alintiaktif = False
                                             sayfalar.Visibility = Visibility.Visible
                                             kaydirma.ScrollToVerticalOffset(CDbl(kaydirmahafizasi))
-                                            kaydirmahafizasi = False
+                                            kaydirmahafizasi = 0
                                             cubugugoster.Visibility = Visibility.Visible
                                         Catch ex As Exception
                                         End Try

@@ -203,14 +203,17 @@ Partial Public Class DrawingWindow
                                             graphicSample = System.Drawing.Graphics.FromImage(checkImage)
 
 
-                                            ' The canvas position of the mark is used as a screen
-                                            ' position moved 7 pixels up and left. For example, a
-                                            ' mark at (100, 50) copies from screen point (93, 43).
+                                            ' The canvas position of the mark, less the scroll
+                                            ' offset, is used as a screen position moved 7 pixels
+                                            ' up and left. For example, a mark at (100, 50) on an
+                                            ' unscrolled page copies from screen point (93, 43).
                                             ' The picture matches the mark only while the canvas
                                             ' sits at that offset on the screen.
-                                            graphicSample.CopyFromScreen(CInt(Controls.InkCanvas.GetLeft(gostermelikdikdortgen) - 7), CInt(Controls.InkCanvas.GetTop(gostermelikdikdortgen) - 7), 0, 0, checkImage.Size, System.Drawing.CopyPixelOperation.SourceCopy)
+                                            graphicSample.CopyFromScreen(CInt(Controls.InkCanvas.GetLeft(gostermelikdikdortgen) - 7), CInt(Controls.InkCanvas.GetTop(gostermelikdikdortgen) - 7 - kaydirma.VerticalOffset), 0, 0, checkImage.Size, System.Drawing.CopyPixelOperation.SourceCopy)
 
+                                            graphicSample.Dispose()
                                             alintiresimkodlar(kagitlar(_pageNumber - 1), checkImage)
+                                            checkImage.Dispose()
 
                                             alintiaktif = False
                                             sayfalar.Visibility = Windows.Visibility.Visible
@@ -218,7 +221,7 @@ Partial Public Class DrawingWindow
                                             pasifdugmesikapali = True
                                             deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
                                             kaydirma.ScrollToVerticalOffset(kaydirmahafizasi)
-                                            kaydirmahafizasi = False
+                                            kaydirmahafizasi = 0
                                             cubugugoster.Visibility = Windows.Visibility.Visible
                                         Catch ex As Exception
 
@@ -303,7 +306,7 @@ Partial Public Class DrawingWindow
                     konum.Y = Mouse.GetPosition(ogren).Y
 
                     If basla.geneldegiskenler.arkasayfadaresimtiklandi = False Then
-                        If ogren.Name <> "solustkose" Or ogren.Name <> "buyutmedugmesi" Then
+                        If ogren.Name <> "solustkose" And ogren.Name <> "buyutmedugmesi" Then
                             solustkose.Visibility = Windows.Visibility.Visible
                             buyutmedugmesi.Visibility = Windows.Visibility.Visible
                         End If
