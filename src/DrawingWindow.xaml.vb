@@ -1,252 +1,224 @@
+Imports System.Runtime.InteropServices
+Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Ink
+Imports System.Windows.Input
+Imports System.Windows.Media
 Imports System.Windows.Shapes
+Imports Drawing = System.Drawing
 
 Partial Public Class DrawingWindow
     Inherits System.Windows.Window
 
-    ' --------------------------------- sayfa yedekleme
+    ''' <summary>
+    ''' Win32 returns a signed short, but here it is declared UShort, so a set high bit reads as
+    ''' &amp;H8000 (32768) rather than a negative number. Test it with a bit mask, not with a
+    ''' less-than-zero check.
+    ''' </summary>
+    <DllImport("user32.dll")> Private Shared Function GetAsyncKeyState(vKey As Integer) As UShort
+    End Function
+    <DllImport("gdi32.dll")> Friend Shared Function DeleteObject(hObject As IntPtr) As Boolean
+    End Function
 
 
     ''' <summary>
-    ''' Saves the current sheet's strokes, shapes and vertical scroll position into that sheet's
-    ''' storage, then clears the undo history. Sheets 0 to 20 have storage; any other page number
-    ''' saves no strokes or shapes.
+    ''' Starting stroke width. It is an Int32, so any size change moves in whole steps.
     ''' </summary>
-    Private Sub sayfayiyedekle()
-        ' The overlay is removed before the children are copied. It is a Frame, not a Shape, so
-        ' copying it into a List(Of Shape) would throw InvalidCastException. After this line every
-        ' remaining child of saydam must be a Shape.
-        saydam.Children.Remove(katman)
-        If _pageNumber = 1 Then
-            ' The sheet's storage is cleared first, so saving the same sheet twice replaces its
-            ' contents instead of adding duplicates.
-            kagit1silgilistesi.Clear()
-            kagit1dogrulistesi.Clear()
+    Private _strokeWidth As Int32 = 2
+    Dim color1 As Color = Colors.Black
+    Public _toolbarSpacing As Int32 = 60
+    Dim _dotActive As Boolean = False
+    Dim silgiaktif As Boolean = False
+    Dim noneaktif As Boolean = False
+    ''' <summary>
+    ''' Starts True, unlike every other mode flag in this block except pasifdugmesikapali.
+    ''' </summary>
+    Dim cizgisorgu As Boolean = True
+    Dim dogrusorgu As Boolean = False
+    Dim secaktif As Boolean = False
+    Dim cizgisilaktif As Boolean = False
+    Dim alintiaktif As Boolean = False
+    Dim pasifdugmesikapali As Boolean = True
+    Dim dikdortgensorgu As Boolean = False
+    Dim ovalsorgu As Boolean = False
+    Dim cembersorgu As Boolean = False
+    Dim kaydirmahafizasi As Double = 0
+    ''' <summary>
+    ''' A Visual Basic array declares its upper bound, so (20) gives 21 elements, indices 0 through
+    ''' 20.
+    ''' </summary>
+    Dim sayfakaydirmalari(20) As Integer
+    Dim silgisapma As Int32 = 25
+    Dim silgidegeri As Int32 = 50
+    Dim yapilanislemler As New ListBox
+    Dim dogrulistesi As New List(Of Shape)
+    ''' <summary>
+    ''' One shared instance, like the two below. A WPF element can have only one visual parent, so
+    ''' it can sit in only one panel's Children at a time, and adding it to a second panel throws.
+    ''' </summary>
+    Dim göstermelikdogru As New Line
 
-            ' Stroke is a class, so the saved collection holds the same Stroke objects as the
-            ' canvas, not copies. An empty canvas runs zero times and leaves the sheet's storage
-            ' empty.
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit1silgilistesi.Add(saydam.Strokes(i))
-            Next
-            ' The shapes stay children of saydam. The list only holds references to them.
-            For i = 0 To saydam.Children.Count - 1
-                kagit1dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 2 Then
-            kagit2silgilistesi.Clear()
-            kagit2dogrulistesi.Clear()
+    Dim gostermelikdikdortgen As New Rectangle
+    Dim gostermelikelips As New Ellipse
+    Dim silgilistesi As New List(Of StrokeCollection)
+    Dim tampongoruntu As New StrokeCollection
+    Dim tekkayit As Int32 = 0
+    Dim listelistesi As New List(Of List(Of Shape))
+    Dim _pageNumber As Int32 = 1
+    Dim ogren2 As New Image
+    Dim ogrentasiniyor As Boolean = False
+    Dim ogren2tasiniyor As Boolean = False
+    Dim buyutdugmesigorunurluk As Boolean = False
+    Dim boyutlandir As Boolean = False
+    ''' <summary>
+    ''' This is a Windows Forms ListBox, not the WPF ListBox used for yapilanislemler.
+    ''' </summary>
+    Dim renkkodlari As New Forms.ListBox
 
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit2silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit2dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 3 Then
-            kagit3silgilistesi.Clear()
-            kagit3dogrulistesi.Clear()
+    ''' <summary>
+    ''' The current tool is kept as a string, so every comparison has to match this exact spelling.
+    ''' </summary>
+    Dim _currentTool As String = "normal"
+    ''' <summary>
+    ''' All 21 Page1 instances are built when the window is constructed, whether or not they are
+    ''' ever shown. Field initializers run in declaration order, so kagit6 is built before kagit5,
+    ''' and kagit16 before kagit15.
+    ''' </summary>
+    Dim kagit0 As New Page1
+    Dim kagit1 As New Page1
+    Dim kagit2 As New Page1
+    Dim kagit3 As New Page1
+    Dim kagit4 As New Page1
+    Dim kagit6 As New Page1
+    Dim kagit5 As New Page1
+    Dim kagit7 As New Page1
+    Dim kagit8 As New Page1
+    Dim kagit9 As New Page1
+    Dim kagit10 As New Page1
+    Dim kagit11 As New Page1
+    Dim kagit12 As New Page1
+    Dim kagit13 As New Page1
+    Dim kagit14 As New Page1
+    Dim kagit16 As New Page1
+    Dim kagit15 As New Page1
+    Dim kagit17 As New Page1
+    Dim kagit18 As New Page1
+    Dim kagit19 As New Page1
+    Dim kagit20 As New Page1
+    ''' <summary>
+    ''' Upper bound 20 gives slots 0 through 20, one for each of kagit0 to kagit20. Every slot is
+    ''' Nothing until code assigns it, because nothing in the declarations fills the array.
+    ''' </summary>
+    Dim kagitlar(20) As Page1
+    Dim kagit0dogrulistesi As New List(Of Shape)
+    Dim kagit1dogrulistesi As New List(Of Shape)
+    Dim kagit2dogrulistesi As New List(Of Shape)
+    Dim kagit3dogrulistesi As New List(Of Shape)
+    Dim kagit4dogrulistesi As New List(Of Shape)
+    Dim kagit5dogrulistesi As New List(Of Shape)
+    Dim kagit6dogrulistesi As New List(Of Shape)
+    Dim kagit7dogrulistesi As New List(Of Shape)
+    Dim kagit8dogrulistesi As New List(Of Shape)
+    Dim kagit9dogrulistesi As New List(Of Shape)
+    Dim kagit10dogrulistesi As New List(Of Shape)
+    Dim kagit11dogrulistesi As New List(Of Shape)
+    Dim kagit12dogrulistesi As New List(Of Shape)
+    Dim kagit13dogrulistesi As New List(Of Shape)
+    Dim kagit14dogrulistesi As New List(Of Shape)
+    Dim kagit15dogrulistesi As New List(Of Shape)
+    Dim kagit16dogrulistesi As New List(Of Shape)
+    Dim kagit17dogrulistesi As New List(Of Shape)
+    Dim kagit18dogrulistesi As New List(Of Shape)
+    Dim kagit19dogrulistesi As New List(Of Shape)
+    Dim kagit20dogrulistesi As New List(Of Shape)
+    Dim kagit0silgilistesi As New StrokeCollection
+    Dim kagit1silgilistesi As New StrokeCollection
+    Dim kagit2silgilistesi As New StrokeCollection
+    Dim kagit3silgilistesi As New StrokeCollection
+    Dim kagit4silgilistesi As New StrokeCollection
+    Dim kagit5silgilistesi As New StrokeCollection
+    Dim kagit6silgilistesi As New StrokeCollection
+    Dim kagit7silgilistesi As New StrokeCollection
+    Dim kagit8silgilistesi As New StrokeCollection
+    Dim kagit9silgilistesi As New StrokeCollection
+    Dim kagit10silgilistesi As New StrokeCollection
+    Dim kagit11silgilistesi As New StrokeCollection
+    Dim kagit12silgilistesi As New StrokeCollection
+    Dim kagit13silgilistesi As New StrokeCollection
+    Dim kagit14silgilistesi As New StrokeCollection
+    Dim kagit15silgilistesi As New StrokeCollection
+    Dim kagit16silgilistesi As New StrokeCollection
+    Dim kagit17silgilistesi As New StrokeCollection
+    Dim kagit18silgilistesi As New StrokeCollection
+    Dim kagit19silgilistesi As New StrokeCollection
+    Dim kagit20silgilistesi As New StrokeCollection
+    Dim resimsize1 As Drawing.Point
+    Dim resimsize2 As Drawing.Point
+    Dim resimsize3 As Drawing.Point
+    Dim resimsize4 As Drawing.Point
+    Dim resimsize5 As Drawing.Point
+    Dim resimsize6 As Drawing.Point
+    Dim resimsize7 As Drawing.Point
+    Dim resimsize8 As Drawing.Point
+    Dim resimsize9 As Drawing.Point
+    Dim resimsize10 As Drawing.Point
+    Dim resimsize11 As Drawing.Point
+    Dim resimsize12 As Drawing.Point
+    Dim resimsize13 As Drawing.Point
+    Dim resimsize14 As Drawing.Point
+    Dim resimsize15 As Drawing.Point
+    Dim resimsize16 As Drawing.Point
+    Dim resimsize17 As Drawing.Point
+    Dim resimsize18 As Drawing.Point
+    Dim resimsize19 As Drawing.Point
+    Dim resimsize20 As Drawing.Point
+    ''' <summary>
+    ''' Each of these is Nothing until assigned. Like resimsize, they are numbered 1 to 20, while
+    ''' the page fields run from 0 to 20.
+    ''' </summary>
+    Dim resim1 As ImageSource
+    Dim resim2 As ImageSource
+    Dim resim3 As ImageSource
+    Dim resim4 As ImageSource
+    Dim resim5 As ImageSource
+    Dim resim6 As ImageSource
+    Dim resim7 As ImageSource
+    Dim resim8 As ImageSource
+    Dim resim9 As ImageSource
+    Dim resim10 As ImageSource
+    Dim resim11 As ImageSource
+    Dim resim12 As ImageSource
+    Dim resim13 As ImageSource
+    Dim resim14 As ImageSource
+    Dim resim15 As ImageSource
+    Dim resim16 As ImageSource
+    Dim resim17 As ImageSource
+    Dim resim18 As ImageSource
+    Dim resim19 As ImageSource
+    Dim resim20 As ImageSource
+    ''' <summary>
+    ''' Evaluated as a field initializer, so it runs before InitializeComponent, as does the cursor
+    ''' load below. It uses the entry assembly's folder, not the current working directory.
+    ''' </summary>
+    Dim programinyolu As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetEntryAssembly.Location)
+    ''' <summary>
+    ''' Any exception from loading this cursor file is raised while the window is being constructed,
+    ''' so no DrawingWindow is created.
+    ''' </summary>
+    Dim paintBrush As New Cursor(programinyolu + "/veriler\kalem3.cur")
+    Dim katman As New Frame
+    ''' <summary>
+    ''' Upper bound 19 gives 20 slots, indices 0 through 19. Each holds Nothing until an answer is
+    ''' stored.
+    ''' </summary>
+    Dim cevaplar(19) As String
 
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit3silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit3dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 4 Then
-            kagit4silgilistesi.Clear()
-            kagit4dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit4silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit4dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 5 Then
-            kagit5silgilistesi.Clear()
-            kagit5dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit5silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit5dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 6 Then
-            kagit6silgilistesi.Clear()
-            kagit6dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit6silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit6dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 7 Then
-            kagit7silgilistesi.Clear()
-            kagit7dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit7silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit7dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 8 Then
-            kagit8silgilistesi.Clear()
-            kagit8dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit8silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit8dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 9 Then
-            kagit9silgilistesi.Clear()
-            kagit9dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit9silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit9dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 10 Then
-            kagit10silgilistesi.Clear()
-            kagit10dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit10silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit10dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 11 Then
-            kagit11silgilistesi.Clear()
-            kagit11dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit11silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit11dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 12 Then
-            kagit12silgilistesi.Clear()
-            kagit12dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit12silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit12dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 13 Then
-            kagit13silgilistesi.Clear()
-            kagit13dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit13silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit13dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 14 Then
-            kagit14silgilistesi.Clear()
-            kagit14dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit14silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit14dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 15 Then
-            kagit15silgilistesi.Clear()
-            kagit15dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit15silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit15dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 16 Then
-            kagit16silgilistesi.Clear()
-            kagit16dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit16silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit16dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 17 Then
-            kagit17silgilistesi.Clear()
-            kagit17dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit17silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit17dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 18 Then
-            kagit18silgilistesi.Clear()
-            kagit18dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit18silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit18dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 19 Then
-            kagit19silgilistesi.Clear()
-            kagit19dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit19silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit19dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 20 Then
-            kagit20silgilistesi.Clear()
-            kagit20dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit20silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit20dogrulistesi.Add(saydam.Children(i))
-            Next
-        ElseIf _pageNumber = 0 Then
-            kagit0silgilistesi.Clear()
-            kagit0dogrulistesi.Clear()
-
-            For i = 0 To saydam.Strokes.Count - 1
-                kagit0silgilistesi.Add(saydam.Strokes(i))
-            Next
-            For i = 0 To saydam.Children.Count - 1
-                kagit0dogrulistesi.Add(saydam.Children(i))
-            Next
-        End If
-
-        ' _pageNumber must be within the bounds of sayfakaydirmalari, even when no branch above
-        ' matched. CInt rounds half to even, so an offset of 120.5 is stored as 120 and 121.5 as
-        ' 122.
-        sayfakaydirmalari(_pageNumber) = CInt(kaydirma.VerticalOffset)
-        ' The undo history is cleared on every save, so after leaving a sheet none of its earlier
-        ' steps can be undone.
-        listelistesi.Clear()
-        silgilistesi.Clear()
-        dogrulistesi.Clear()
-        ' The list box of performed actions is emptied along with the undo lists, so it lists no
-        ' steps from the sheet just left.
-        yapilanislemler.Items.Clear()
+    ''' <summary>
+    ''' Field initializers have already run when this body starts. Any code that touches the named
+    ''' XAML elements has to come after InitializeComponent, because those fields are still Nothing
+    ''' before it.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
     End Sub
 End Class
