@@ -27,7 +27,7 @@ Partial Public Class DrawingWindow
         Me.Topmost = True
         silgi.Visibility = Visibility.Hidden
         solustkose.Visibility = Visibility.Hidden
-        BuyButton.Visibility = Visibility.Hidden
+        buyuk.Visibility = Visibility.Hidden
         geneldegiskenler.sayfagenisligi = Me.Width
 
         kagitlar(0) = kagit1
@@ -70,7 +70,7 @@ Partial Public Class DrawingWindow
         acilirpanellerigizle()
         kaydirma.VerticalScrollBarVisibility = ScrollBarVisibility.Hidden
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         cizgisorgu = True
         silgiaktif = False
         cizgisilaktif = False
@@ -99,7 +99,7 @@ Partial Public Class DrawingWindow
         pembe.Background = New SolidColorBrush(ColorConverter.ConvertFromString(renkkodlari.Items(1).ToString))
         turuncu.Background = New SolidColorBrush(ColorConverter.ConvertFromString(renkkodlari.Items(2).ToString))
         acikyeşil.Background = New SolidColorBrush(ColorConverter.ConvertFromString(renkkodlari.Items(3).ToString))
-        WhiteButton2.Background = New SolidColorBrush(ColorConverter.ConvertFromString(renkkodlari.Items(4).ToString))
+        beyaz.Background = New SolidColorBrush(ColorConverter.ConvertFromString(renkkodlari.Items(4).ToString))
 
     End Sub
     Private Sub renkleridosyayayaz()

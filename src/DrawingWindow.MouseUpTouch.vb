@@ -219,7 +219,7 @@ Partial Public Class DrawingWindow
                                             sayfalar.Visibility = Windows.Visibility.Visible
                                             saydam.Cursor = Cursors.ScrollAll
                                             pasifdugmesikapali = True
-                                            deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+                                            pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
                                             kaydirma.ScrollToVerticalOffset(kaydirmahafizasi)
                                             kaydirmahafizasi = 0
                                             cubugugoster.Visibility = Windows.Visibility.Visible

@@ -52,7 +52,7 @@ Partial Public Class DrawingWindow
         ' Page n is shown from kagitlar(n - 1), so page 1 uses index 0.
         katman.Navigate(kagitlar(0))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         ' _pageNumber must be the new page before sayfayigeriyukle and butonrengi run, because
         ' both read it.
         _pageNumber = 1
@@ -67,7 +67,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(1))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 2
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -80,7 +80,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(2))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 3
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -93,7 +93,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(3))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 4
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -106,7 +106,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(4))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 5
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -119,7 +119,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(5))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 6
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -132,7 +132,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(6))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 7
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -146,7 +146,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(7))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 8
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -160,7 +160,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(8))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 9
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -174,7 +174,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(9))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 10
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -188,7 +188,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(10))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 11
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -202,7 +202,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(11))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 12
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -216,7 +216,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(12))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 13
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -230,7 +230,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(13))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 14
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -244,7 +244,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(14))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 15
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -258,7 +258,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(15))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 16
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -272,7 +272,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(16))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 17
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -286,7 +286,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(17))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 18
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -300,7 +300,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(18))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 19
         sayfayigeriyukle()
         butonrengi(_pageNumber)
@@ -314,7 +314,7 @@ Partial Public Class DrawingWindow
         saydam.Children.Clear()
         katman.Navigate(kagitlar(19))
         pasifdugmesikapali = True
-        deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
         _pageNumber = 20
         sayfayigeriyukle()
         butonrengi(_pageNumber)

@@ -53,7 +53,7 @@ Partial Public Class DrawingWindow
     ''' <summary>
     ''' Moving over any of these tool buttons closes open pop-up panels.
     ''' </summary>
-    Private Sub alem_MouseMove(sender As Object, e As MouseEventArgs) Handles HidePanelsButton.MouseMove, deneme.MouseMove, SelectButton.MouseMove, sil.MouseMove, alinti.MouseMove, gerii.MouseMove, ScreenTextButton.MouseMove
+    Private Sub kalem_MouseMove(sender As Object, e As MouseEventArgs) Handles kalem.MouseMove, pasifdugmesi.MouseMove, SelectButton.MouseMove, sil.MouseMove, alinti.MouseMove, gerii.MouseMove, ScreenTextButton.MouseMove
 
         acilirpanellerigizle()
 
@@ -316,12 +316,12 @@ Partial Public Class DrawingWindow
         saydam.Cursor = Cursors.Arrow
         saydam.EditingMode = InkCanvasEditingMode.Ink
 
-        ' deneme's background is set only on the first pass while pasifdugmesikapali is False.
+        ' pasifdugmesi's background is set only on the first pass while pasifdugmesikapali is False.
         If pasifdugmesikapali = False Then
 
             pasifdugmesikapali = True
 
-            deneme.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
+            pasifdugmesi.Background = New SolidColorBrush(ColorConverter.ConvertFromString("#FFF4F5FD"))
 
         End If
 

@@ -207,7 +207,7 @@ Partial Public Class DrawingWindow
         saydam.DefaultDrawingAttributes.Color = color1
         ucsec()
         pasifdugmesikapali = True
-        deneme.Background = New System.Windows.Media.SolidColorBrush(System.Windows.Media.ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New System.Windows.Media.SolidColorBrush(System.Windows.Media.ColorConverter.ConvertFromString("#FFF4F5FD"))
         aktif()
     End Sub
     Private Function colorPicker() As MediaColor
@@ -265,7 +265,7 @@ Partial Public Class DrawingWindow
         color1 = ColorConverter.ConvertFromString(renkkodlari.Items(0).ToString)
         ApplyPenColor()
     End Sub
-    Private Sub beyaz_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles WhiteButton2.Click
+    Private Sub beyaz_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles beyaz.Click
         color1 = ColorConverter.ConvertFromString(renkkodlari.Items(4).ToString)
         ApplyPenColor()
     End Sub
@@ -517,13 +517,13 @@ Partial Public Class DrawingWindow
         ' Navigating to an empty address leaves katman showing no page.
         katman.Navigate("")
     End Sub
-    Private Sub deneme_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles deneme.Click
+    Private Sub pasifdugmesi_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles pasifdugmesi.Click
         acilirpanellerigizle()
         ' pasifdugmesikapali True means drawing mode. Turning it False empties katman, stops
         ' inking and hides the page scroll bar.
         If pasifdugmesikapali Then
             pasifdugmesikapali = False
-            deneme.Background = New System.Windows.Media.SolidColorBrush(System.Windows.Media.ColorConverter.ConvertFromString("#FFACEA9A"))
+            pasifdugmesi.Background = New System.Windows.Media.SolidColorBrush(System.Windows.Media.ColorConverter.ConvertFromString("#FFACEA9A"))
             saydam.Background = New System.Windows.Media.SolidColorBrush(System.Windows.Media.ColorConverter.ConvertFromString("#00000000"))
             saydam.EditingMode = InkCanvasEditingMode.None
             sayfalarigizle()
@@ -531,7 +531,7 @@ Partial Public Class DrawingWindow
             cubugugoster.Visibility = Windows.Visibility.Hidden
         Else
             pasifdugmesikapali = True
-            deneme.Background = New System.Windows.Media.SolidColorBrush(System.Windows.Media.ColorConverter.ConvertFromString("#FFF4F5FD"))
+            pasifdugmesi.Background = New System.Windows.Media.SolidColorBrush(System.Windows.Media.ColorConverter.ConvertFromString("#FFF4F5FD"))
             aktif()
             ' Uses the same page mapping as temizle2. The current page is reloaded because passive
             ' mode navigated katman to an empty address.
@@ -548,7 +548,7 @@ Partial Public Class DrawingWindow
     ''' <summary>
     ''' Selects freehand ink and leaves passive mode if it was on.
     ''' </summary>
-    Private Sub alem_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles HidePanelsButton.Click
+    Private Sub kalem_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles kalem.Click
         cizgisorgu = True
         silgiaktif = False
         cizgisilaktif = False
@@ -560,7 +560,7 @@ Partial Public Class DrawingWindow
         saydam.EditingMode = InkCanvasEditingMode.Ink
         If pasifdugmesikapali = False Then
             pasifdugmesikapali = True
-            deneme.Background = New System.Windows.Media.SolidColorBrush(System.Windows.Media.ColorConverter.ConvertFromString("#FFF4F5FD"))
+            pasifdugmesi.Background = New System.Windows.Media.SolidColorBrush(System.Windows.Media.ColorConverter.ConvertFromString("#FFF4F5FD"))
         End If
         acilirpanellerigizle()
         aktif()
@@ -611,7 +611,7 @@ Partial Public Class DrawingWindow
         acilirpanellerigizle()
         kaydirma.VerticalScrollBarVisibility = ScrollBarVisibility.Hidden
         pasifdugmesikapali = True
-        deneme.Background = New System.Windows.Media.SolidColorBrush(System.Windows.Media.ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New System.Windows.Media.SolidColorBrush(System.Windows.Media.ColorConverter.ConvertFromString("#FFF4F5FD"))
         cizgisorgu = True
         silgiaktif = False
         cizgisilaktif = False
@@ -676,7 +676,7 @@ Partial Public Class DrawingWindow
         ' Pops the "temizle" entry that alinti_Click pushed, restoring the strokes and shapes
         ' cleared for the cut.
         undo2()
-        BuyButton.Visibility = Windows.Visibility.Hidden
+        buyuk.Visibility = Windows.Visibility.Hidden
         saydam.Background = New System.Windows.Media.SolidColorBrush(System.Windows.Media.ColorConverter.ConvertFromString("#00000000"))
         saydam.Cursor = Cursors.Arrow
         saydam.EditingMode = InkCanvasEditingMode.None
@@ -693,7 +693,7 @@ Partial Public Class DrawingWindow
         ' Pushes a "temizle" entry that buyut later pops with undo2. The two must stay paired, or
         ' undo2 in buyut reverts an unrelated action.
         temizle2()
-        BuyButton.Visibility = Windows.Visibility.Visible
+        buyuk.Visibility = Windows.Visibility.Visible
         sayfalar.Visibility = Windows.Visibility.Hidden
         katman.Visibility = Windows.Visibility.Hidden
         ' Saves this page's scroll offset so buyut can return to the same place. sayfakaydirmalari
@@ -710,12 +710,12 @@ Partial Public Class DrawingWindow
         panel.Visibility = Windows.Visibility.Visible
         undo2()
         aktif()
-        BuyButton.Visibility = Windows.Visibility.Hidden
+        buyuk.Visibility = Windows.Visibility.Hidden
         sayfalar.Visibility = Windows.Visibility.Visible
         saydam.EditingMode = InkCanvasEditingMode.Ink
         katman.Visibility = Windows.Visibility.Visible
         pasifdugmesikapali = True
-        deneme.Background = New System.Windows.Media.SolidColorBrush(System.Windows.Media.ColorConverter.ConvertFromString("#FFF4F5FD"))
+        pasifdugmesi.Background = New System.Windows.Media.SolidColorBrush(System.Windows.Media.ColorConverter.ConvertFromString("#FFF4F5FD"))
         ' Restores the offset saved for this page in kucuk_MouseUp.
         kaydirma.ScrollToVerticalOffset(sayfakaydirmalari(_pageNumber))
         cubugugoster.Visibility = Windows.Visibility.Visible
