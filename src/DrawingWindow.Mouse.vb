@@ -11,7 +11,7 @@ Imports System.Windows.Ink
 Partial Public Class DrawingWindow
     Inherits System.Windows.Window
 
-    Private Sub MainWindow_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub DrawingWindow_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         ' The file must exist, and renkleriyerlestir needs at least five lines that ColorConverter
         ' accepts. Fewer lines throw on Items(n), and an unrecognised colour string throws as
         ' well.

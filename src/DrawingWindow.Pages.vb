@@ -701,7 +701,7 @@ Partial Public Class DrawingWindow
     ''' Selects the line tool alone. The other shape flags and the eraser, select and clip modes are
     ''' all switched off, so only one drawing mode is active.
     ''' </summary>
-    Private Sub line_MouseDown(sender As Object, e As Input.MouseButtonEventArgs) Handles line.MouseUp
+    Private Sub line_MouseUp(sender As Object, e As Input.MouseButtonEventArgs) Handles line.MouseUp
         dogrusorgu = True
         dikdortgensorgu = False
         ovalsorgu = False

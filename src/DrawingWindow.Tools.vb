@@ -13,10 +13,10 @@ Imports MediaColor = System.Windows.Media.Color
 Partial Public Class DrawingWindow
     Inherits Window
     ''' <summary>
-    ''' Runs on MouseUp despite its name. dogrusorgu marks every shape tool. A straight line is the
+    ''' dogrusorgu marks every shape tool. A straight line is the
     ''' case where the rectangle, oval and circle flags are all False.
     ''' </summary>
-    Private Sub cizgi2_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles cizgi2.MouseUp
+    Private Sub cizgi2_MouseUp(sender As Object, e As MouseButtonEventArgs) Handles cizgi2.MouseUp
         dogrusorgu = True
         dikdortgensorgu = False
         ovalsorgu = False
@@ -34,7 +34,7 @@ Partial Public Class DrawingWindow
         aktif()
         acilirpanellerigizle()
     End Sub
-    Private Sub rectangle1_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles rectangle1.MouseUp
+    Private Sub rectangle1_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles rectangle1.MouseUp
         dogrusorgu = True
         dikdortgensorgu = True
         ovalsorgu = False
@@ -50,7 +50,7 @@ Partial Public Class DrawingWindow
         aktif()
         acilirpanellerigizle()
     End Sub
-    Private Sub rectangle2_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles rectangle2.MouseUp
+    Private Sub rectangle2_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles rectangle2.MouseUp
         dogrusorgu = True
         dikdortgensorgu = True
         ovalsorgu = False
@@ -66,7 +66,7 @@ Partial Public Class DrawingWindow
         aktif()
         acilirpanellerigizle()
     End Sub
-    Private Sub oval1_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles oval1.MouseUp
+    Private Sub oval1_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles oval1.MouseUp
         dogrusorgu = True
         dikdortgensorgu = False
         ovalsorgu = True
@@ -82,7 +82,7 @@ Partial Public Class DrawingWindow
         aktif()
         acilirpanellerigizle()
     End Sub
-    Private Sub oval2_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles oval2.MouseUp
+    Private Sub oval2_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles oval2.MouseUp
         dogrusorgu = True
         dikdortgensorgu = False
         ovalsorgu = True
@@ -98,7 +98,7 @@ Partial Public Class DrawingWindow
         aktif()
         acilirpanellerigizle()
     End Sub
-    Private Sub cember1_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles cember1.MouseUp
+    Private Sub cember1_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles cember1.MouseUp
         dogrusorgu = True
         dikdortgensorgu = False
         ovalsorgu = False
@@ -114,7 +114,7 @@ Partial Public Class DrawingWindow
         aktif()
         acilirpanellerigizle()
     End Sub
-    Private Sub cember2_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles cember2.MouseUp
+    Private Sub cember2_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles cember2.MouseUp
         dogrusorgu = True
         dikdortgensorgu = False
         ovalsorgu = False
@@ -293,103 +293,103 @@ Partial Public Class DrawingWindow
         ' The stylus eraser is kept the same size as the on-screen silgi preview.
         saydam.EraserShape = New EllipseStylusShape(boy, boy)
     End Sub
-    Private Sub sekiz_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles sekiz.MouseUp
+    Private Sub sekiz_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles sekiz.MouseUp
         silgidegeri = 300
         silgiboy(300)
         acilirpanellerigizle()
     End Sub
-    Private Sub sekizr_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles sekizr.MouseUp
+    Private Sub sekizr_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles sekizr.MouseUp
         silgidegeri = 300
         silgiboy(300)
         acilirpanellerigizle()
     End Sub
-    Private Sub dört_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles dört.MouseUp
+    Private Sub dört_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles dört.MouseUp
         silgidegeri = 150
         silgiboy(150)
         acilirpanellerigizle()
     End Sub
-    Private Sub dörtr_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles dörtr.MouseUp
+    Private Sub dörtr_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles dörtr.MouseUp
         silgidegeri = 150
         silgiboy(150)
         acilirpanellerigizle()
     End Sub
-    Private Sub iki_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles iki.MouseUp
+    Private Sub iki_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles iki.MouseUp
         silgidegeri = 70
         silgiboy(70)
         acilirpanellerigizle()
     End Sub
-    Private Sub ikir_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles ikir.MouseUp
+    Private Sub ikir_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles ikir.MouseUp
         silgidegeri = 70
         silgiboy(70)
         acilirpanellerigizle()
     End Sub
-    Private Sub bir_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles bir.MouseUp
+    Private Sub bir_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles bir.MouseUp
         silgidegeri = 30
         silgiboy(30)
         acilirpanellerigizle()
     End Sub
-    Private Sub birr_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles birr.MouseUp
+    Private Sub birr_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles birr.MouseUp
         silgidegeri = 30
         silgiboy(30)
         acilirpanellerigizle()
     End Sub
-    Private Sub sifir_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles sifir.MouseUp
+    Private Sub sifir_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles sifir.MouseUp
         silgidegeri = 15
         silgiboy(15)
         acilirpanellerigizle()
     End Sub
-    Private Sub sifirr_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles sifirr.MouseUp
+    Private Sub sifirr_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles sifirr.MouseUp
         silgidegeri = 15
         silgiboy(15)
         acilirpanellerigizle()
     End Sub
-    Private Sub sekiz1_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles sekiz1.MouseUp
+    Private Sub sekiz1_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles sekiz1.MouseUp
         ' The width is stored before ApplyPenColor runs, so the reapply step sees the new value.
         _strokeWidth = 40
         ApplyPenColor()
         acilirpanellerigizle()
     End Sub
-    Private Sub sekizr1_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles sekizr1.MouseUp
+    Private Sub sekizr1_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles sekizr1.MouseUp
         _strokeWidth = 40
         ApplyPenColor()
         acilirpanellerigizle()
     End Sub
-    Private Sub dört1_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles dört1.MouseUp
+    Private Sub dört1_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles dört1.MouseUp
         _strokeWidth = 10
         ApplyPenColor()
         acilirpanellerigizle()
     End Sub
-    Private Sub dörtr1_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles dörtr1.MouseUp
+    Private Sub dörtr1_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles dörtr1.MouseUp
         _strokeWidth = 10
         ApplyPenColor()
         acilirpanellerigizle()
     End Sub
-    Private Sub iki1_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles iki1.MouseUp
+    Private Sub iki1_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles iki1.MouseUp
         _strokeWidth = 6
         ApplyPenColor()
         acilirpanellerigizle()
     End Sub
-    Private Sub ikir1_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles ikir1.MouseUp
+    Private Sub ikir1_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles ikir1.MouseUp
         _strokeWidth = 6
         ApplyPenColor()
         acilirpanellerigizle()
     End Sub
-    Private Sub bir1_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles bir1.MouseUp
+    Private Sub bir1_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles bir1.MouseUp
         _strokeWidth = 3
         ApplyPenColor()
         acilirpanellerigizle()
     End Sub
-    Private Sub birr1_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles birr1.MouseUp
+    Private Sub birr1_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles birr1.MouseUp
         _strokeWidth = 3
         ApplyPenColor()
         acilirpanellerigizle()
     End Sub
-    Private Sub sifir1_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles sifir1.MouseUp
+    Private Sub sifir1_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles sifir1.MouseUp
         _strokeWidth = 2
         ApplyPenColor()
         acilirpanellerigizle()
     End Sub
-    Private Sub sifirr1_MouseDown(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles sifirr1.MouseUp
+    Private Sub sifirr1_MouseUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles sifirr1.MouseUp
         _strokeWidth = 2
         ApplyPenColor()
         acilirpanellerigizle()
