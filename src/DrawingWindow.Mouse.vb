@@ -196,7 +196,7 @@ Partial Public Class DrawingWindow
                 solustkose.Visibility = Visibility.Visible
             Else
 
-                If _dotActive = False Then
+                If _touchMoved = False Then
                     acilirpanellerigizle()
                     If silgiaktif = True Then
                         _eraserPosition = Mouse.GetPosition(silgicanvas)
@@ -229,7 +229,7 @@ Partial Public Class DrawingWindow
 
                     ElseIf cizgisorgu Then
                         silgi.Visibility = Visibility.Hidden
-                        saydam.Cursor = paintBrush
+                        saydam.Cursor = kalemimleci
                         If tekkayit = 0 Then
                             ' The snapshot is a new collection holding the current stroke
                             ' references. Strokes added to saydam later do not enter it, but the

@@ -43,7 +43,7 @@ Partial Public Class DrawingWindow
 
         ' Stays False only if no touch move has run outside resizing, because TouchMove sets it to
         ' True.
-        If _dotActive = False Then
+        If _touchMoved = False Then
             If silgiaktif = True Then
 
 
@@ -370,7 +370,7 @@ Partial Public Class DrawingWindow
 
         Else
 
-            _dotActive = True
+            _touchMoved = True
             acilirpanellerigizle()
 
             If silgiaktif = True Then
@@ -415,7 +415,7 @@ Partial Public Class DrawingWindow
                     Else
                         If cizgisorgu = True Then
                             silgi.Visibility = Windows.Visibility.Hidden
-                            saydam.Cursor = paintBrush
+                            saydam.Cursor = kalemimleci
                             If tekkayit = 0 Then
                                 ' A new collection holds the strokes present before this pen
                                 ' gesture, so strokes added later do not appear in it. The Stroke

@@ -331,7 +331,7 @@ Partial Public Class DrawingWindow
 
     Private Sub normal_Click(sender As Object, e As RoutedEventArgs) Handles normal.Click
 
-        _currentTool = "normal"
+        _penTip = "normal"
 
         ucsec()
 
@@ -339,7 +339,7 @@ Partial Public Class DrawingWindow
 
     Private Sub kesik_Click(sender As Object, e As RoutedEventArgs) Handles kesik.Click
 
-        _currentTool = "kesik1"
+        _penTip = "kesik1"
 
         ucsec()
 
@@ -347,7 +347,7 @@ Partial Public Class DrawingWindow
 
     Private Sub kesik2_Click(sender As Object, e As RoutedEventArgs) Handles kesik2.Click
 
-        _currentTool = "kesik2"
+        _penTip = "kesik2"
 
         ucsec()
 
@@ -355,13 +355,13 @@ Partial Public Class DrawingWindow
 
     Private Sub ucsec()
 
-        If _currentTool = "normal" Then
+        If _penTip = "normal" Then
 
             saydam.DefaultDrawingAttributes.Height = _strokeWidth
             saydam.DefaultDrawingAttributes.Width = _strokeWidth
             acilirpanellerigizle()
 
-        ElseIf _currentTool = "kesik1" Then
+        ElseIf _penTip = "kesik1" Then
 
             ' Integer halving uses CInt, which rounds half to even. A width of 5 gives 2.5, which
             ' becomes 2, so the tip is 2 high and 10 wide.
@@ -369,7 +369,7 @@ Partial Public Class DrawingWindow
             saydam.DefaultDrawingAttributes.Width = _strokeWidth * 2
             acilirpanellerigizle()
 
-        ElseIf _currentTool = "kesik2" Then
+        ElseIf _penTip = "kesik2" Then
 
             saydam.DefaultDrawingAttributes.Height = _strokeWidth * 2
             saydam.DefaultDrawingAttributes.Width = CInt(_strokeWidth / 2)

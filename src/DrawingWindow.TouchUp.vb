@@ -21,9 +21,9 @@ Partial Public Class DrawingWindow
             buyutmedugmesi.Visibility = Visibility.Hidden
             solustkose.Visibility = Visibility.Hidden
         End If
-        ' Runs only while _dotActive is set, and clears it at the end, so each armed touch is
+        ' Runs only while _touchMoved is set, and clears it at the end, so each armed touch is
         ' handled once.
-        If _dotActive = True Then
+        If _touchMoved = True Then
             If silgiaktif = True Then
 
                 silgi.Visibility = Windows.Visibility.Hidden
@@ -170,7 +170,7 @@ Partial Public Class DrawingWindow
                 End If
             End If
 
-            _dotActive = False
+            _touchMoved = False
         End If
     End Sub
 

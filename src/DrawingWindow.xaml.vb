@@ -27,7 +27,7 @@ Partial Public Class DrawingWindow
     Private _strokeWidth As Int32 = 2
     Dim color1 As Color = Colors.Black
     Public _toolbarSpacing As Int32 = 60
-    Dim _dotActive As Boolean = False
+    Dim _touchMoved As Boolean = False
     Dim silgiaktif As Boolean = False
     Dim noneaktif As Boolean = False
     ''' <summary>
@@ -76,9 +76,9 @@ Partial Public Class DrawingWindow
     Dim renkkodlari As New Forms.ListBox
 
     ''' <summary>
-    ''' The current tool is kept as a string, so every comparison has to match this exact spelling.
+    ''' The pen tip is kept as a string, so every comparison has to match this exact spelling.
     ''' </summary>
-    Dim _currentTool As String = "normal"
+    Dim _penTip As String = "normal"
     ''' <summary>
     ''' All 21 Page1 instances are built when the window is constructed, whether or not they are
     ''' ever shown. Field initializers run in declaration order, so kagit6 is built before kagit5,
@@ -205,7 +205,7 @@ Partial Public Class DrawingWindow
     ''' Any exception from loading this cursor file is raised while the window is being constructed,
     ''' so no DrawingWindow is created.
     ''' </summary>
-    Dim paintBrush As New Cursor(programinyolu + "/veriler\kalem3.cur")
+    Dim kalemimleci As New Cursor(programinyolu + "/veriler\kalem3.cur")
     Dim katman As New Frame
     ''' <summary>
     ''' Upper bound 19 gives 20 slots, indices 0 through 19. Each holds Nothing until an answer is
