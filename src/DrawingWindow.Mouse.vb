@@ -56,7 +56,7 @@ Partial Public Class DrawingWindow
         kagitlar(20) = kagit0
         ' sayfakaydirmalari and kagitlar must already hold 21 entries before Loaded runs.
         For i As Integer = 0 To 20
-            kagitlar(i).Height = "5000"
+            kagitlar(i).Height = 5000
             ' Every page takes the window width, which is also stored in
             ' geneldegiskenler.sayfagenisligi.
             kagitlar(i).Width = Me.Width

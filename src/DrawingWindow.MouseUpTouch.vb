@@ -190,13 +190,10 @@ Partial Public Class DrawingWindow
 
                                             End Try
 
-                                            Dim sizeSample As System.Drawing.Size
                                             Dim graphicSample As System.Drawing.Graphics
                                             ' The preview rectangle has already been removed from
                                             ' the canvas, but its Width, Height and position are
                                             ' still set on the object, so they can still be read.
-                                            sizeSample.Width = CInt(gostermelikdikdortgen.Width)
-                                            sizeSample.Height = CInt(gostermelikdikdortgen.Height)
 
                                             Dim checkImage As New System.Drawing.Bitmap(CInt(gostermelikdikdortgen.Width), CInt(gostermelikdikdortgen.Height), System.Drawing.Imaging.PixelFormat.Format32bppArgb)
 

@@ -430,7 +430,7 @@ Partial Public Class DrawingWindow
 
         ' GetAsyncKeyState is read at call time. Only the high bit, set while the key is held,
         ' counts as pressed.
-        Return CBool(0 <> (GetAsyncKeyState(vKey) And &H8000))
+        Return 0 <> (GetAsyncKeyState(vKey) And &H8000)
 
     End Function
 

@@ -136,12 +136,9 @@ Partial Public Class DrawingWindow
                                                 saydam.Children.Remove(gostermelikdikdortgen)
                                             Catch ex As Exception
                                             End Try
-                                            Dim boyut As New System.Drawing.Size
                                             ' The capture size comes from the preview rectangle,
                                             ' rounded. A 200.4 x 100.6 preview gives a 200 x 101
                                             ' bitmap.
-                                            boyut.Width = CInt(gostermelikdikdortgen.Width)
-                                            boyut.Height = CInt(gostermelikdikdortgen.Height)
                                             Dim resimic As New System.Drawing.Bitmap(CInt(gostermelikdikdortgen.Width), CInt(gostermelikdikdortgen.Height), System.Drawing.Imaging.PixelFormat.Format32bppArgb)
                                             Dim resimicgrafik As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(resimic)
                                             resimicgrafik.CopyFromScreen(CInt(InkCanvas.GetLeft(gostermelikdikdortgen) - 7), CInt(InkCanvas.GetTop(gostermelikdikdortgen) - 7 - kaydirma.VerticalOffset), 0, 0, resimic.Size, System.Drawing.CopyPixelOperation.SourceCopy)
@@ -156,7 +153,7 @@ Partial Public Class DrawingWindow
                                             ' cubugugoster keep their visibility.
                                             alintiaktif = False
                                             sayfalar.Visibility = Visibility.Visible
-                                            kaydirma.ScrollToVerticalOffset(CDbl(kaydirmahafizasi))
+                                            kaydirma.ScrollToVerticalOffset(kaydirmahafizasi)
                                             kaydirmahafizasi = 0
                                             cubugugoster.Visibility = Visibility.Visible
                                         Catch ex As Exception

@@ -177,8 +177,6 @@ Partial Public Class Page1
 
     Public Sub kareli()
         Try
-            Dim s As Integer = 0
-            Dim t As Integer = 0
 
             ' If the page size cannot become a bitmap size, the exception is swallowed here. The
             ' previous background and sayfaayari are left unchanged.
@@ -192,13 +190,11 @@ Partial Public Class Page1
             For goy As Integer = 0 To Me.Height / GridSpacing
                 ' Starting at 1 keeps the first line off the very edge.
                 g.DrawLine(p, 1, 1 + GridSpacing * goy, CInt(Me.Width), 1 + GridSpacing * goy)
-                s += 1
             Next
 
 
             For gox As Integer = 0 To Me.Width / GridSpacing
                 g.DrawLine(p, 1 + GridSpacing * gox, 1, 1 + GridSpacing * gox, CInt(Me.Height))
-                t += 1
             Next
 
             Dim tutamac As IntPtr = b.GetHbitmap()
@@ -220,8 +216,6 @@ Partial Public Class Page1
 
     End Sub
     Public Sub cizgili()
-        Dim s As Integer = 0
-        Dim t As Integer = 0
 
         ' There is no Try here, so a failure in cizgili reaches the caller.
         Dim b As System.Drawing.Bitmap = New System.Drawing.Bitmap(Me.Width, Me.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
@@ -230,7 +224,6 @@ Partial Public Class Page1
 
         For goy As Integer = 0 To Me.Height / GridSpacing
             g.DrawLine(p, 1, 1 + GridSpacing * goy, CInt(Me.Width), 1 + GridSpacing * goy)
-            s += 1
         Next
         Dim tutamac As IntPtr = b.GetHbitmap()
         zemin.Source = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(
@@ -248,8 +241,6 @@ Partial Public Class Page1
 
 
         Try
-            Dim s As Integer = 0
-            Dim t As Integer = 0
 
             ' A new ARGB bitmap is fully transparent, so the page Background (white or gray) shows
             ' through.
