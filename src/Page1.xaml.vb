@@ -5,7 +5,6 @@ Imports System.Windows.Media
 Imports System.Windows.Media.Imaging
 Partial Public Class Page1
 
-    '1. kısımı genel değişkenler
     Public GridSpacing As Integer = 60
     Dim konum As System.Drawing.Point
     Dim alintiresimtasima As Boolean = False
@@ -16,7 +15,6 @@ Partial Public Class Page1
     Public silgiaktif As Boolean = False   'DİKKAT
     Dim up As Boolean
 
-    '2. kısım Form ana komutlar  (Kod dosyasındaki form yükleme/kapatma vs işlerin yapıldığı kısım)
     Private Sub sayfa_Loaded(sender As Object, e As System.Windows.RoutedEventArgs) Handles MyBase.Loaded
         solustkose.Visibility = Windows.Visibility.Hidden
         basla.geneldegiskenler.arkasayfadaresimtiklandi = False
@@ -25,7 +23,6 @@ Partial Public Class Page1
         zemin.Width = Me.Width
     End Sub
 
-    '3. kısım standart çizgili sayfa arkaplanı vs ayarları
     Public Sub digersekiller(ByVal kaynak As ImageSource, ByVal deger As Integer)
 
         Dim yenires As New Image
@@ -260,7 +257,6 @@ Partial Public Class Page1
         End Try
 
     End Sub
-    '4. kısım Form Görünüm commandları
     Public Sub artir()
         If sayfaayari = "kareli" Then
             ' Steps of 10 starting from 60 keep the spacing between 20 and 200 inclusive.
@@ -393,7 +389,6 @@ Partial Public Class Page1
     End Sub
 
 
-    '5.arkaplan renklendirme vs ayarları 
     Public Sub SetDarkBackground()
         Me.Background = Brushes.Gray
     End Sub
@@ -401,7 +396,6 @@ Partial Public Class Page1
         Me.Background = Brushes.White
     End Sub
 
-    '6.Silgi fonksiyonları
     Private Sub solustkose_MouseUp(sender As Object, e As MouseButtonEventArgs) Handles solustkose.MouseUp
         If basla.geneldegiskenler.onsayafayacizimyapiliyor = False Then
             ' Removes the picture last clicked, whichever one that was.
@@ -414,7 +408,6 @@ Partial Public Class Page1
         End If
     End Sub
 
-    '6.1.Form kapatma
     Public Sub kapat()
 
         ' a sayfasının ana penceresini kapat
